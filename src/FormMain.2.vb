@@ -5,8 +5,6 @@ Partial Public Class FormMain
 
 #Region " Form Variables"
 
-    Private SetAlertBuzy As Boolean
-    Private FeedBackBuzy As Boolean
     ''' <summary>
     ''' Windows message ids for key down and key up.
     ''' </summary>
@@ -24,13 +22,11 @@ Partial Public Class FormMain
     ' uses time between updates for feed rate
     Private currTime, prevTime As Double
 
-    Private kpToggle As Boolean
-
     Private KeyHold, KeyJogA, KeyJogL, KeyJogR As Boolean
 
 #End Region
 
-    Private Sub btnOpenPort_Click(sender As Object, e As EventArgs)
+    Private Sub btnOpenPort_Click(sender As Object, e As EventArgs) Handles btnOpenPort.Click
 
         SkipChange = False
         SetAlertBuzy = False
@@ -118,7 +114,7 @@ Partial Public Class FormMain
     End Sub
 
 
-    Private Sub cbbMachine_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cbbMachine_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbbMachine.SelectedIndexChanged
 
         ' SkipChange suppresses these handlers while the combo boxes are being filled by code.
         If cbbMachine.SelectedItem Is Nothing Or SkipChange Then Exit Sub
@@ -133,7 +129,7 @@ Partial Public Class FormMain
     End Sub
 
 
-    Private Sub cbbMCU_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cbbMCU_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbbMCU.SelectedIndexChanged
 
         If cbbMCU.SelectedItem Is Nothing Or SkipChange Then Exit Sub
 
@@ -145,7 +141,7 @@ Partial Public Class FormMain
     End Sub
 
 
-    Private Sub btnFlashArduino_Click(sender As Object, e As EventArgs)
+    Private Sub btnFlashArduino_Click(sender As Object, e As EventArgs) Handles btnFlashArduino.Click
 
         If Not grbl.IsOpen Then
 
@@ -158,7 +154,7 @@ Partial Public Class FormMain
     End Sub
 
 
-    Private Sub btnUserManualClick(sender As Object, e As EventArgs)
+    Private Sub btnUserManualClick(sender As Object, e As EventArgs) Handles button1.Click
 
         Try
             Process.Start("explorer.exe", Application.StartupPath & "\Documentation")
@@ -169,14 +165,14 @@ Partial Public Class FormMain
     End Sub
 
 
-    Private Sub btnCredits_Click(sender As Object, e As EventArgs)
+    Private Sub btnCredits_Click(sender As Object, e As EventArgs) Handles button2.Click
 
         OpenForm("FormCredits")
 
     End Sub
 
 
-    Private Sub btnRegister_Click(sender As Object, e As EventArgs)
+    Private Sub btnRegister_Click(sender As Object, e As EventArgs) Handles button3.Click
 
         OpenForm("FormRegister")
 
@@ -458,7 +454,7 @@ Partial Public Class FormMain
     ''' Process File line sent percentage message from GRBL interface.
     ''' </summary>
     ''' <param name="Progress"></param>
-    Private Sub grbl_FileLineProcessed(Progress As Integer)
+    Private Sub grbl_FileLineProcessed(Progress As Integer) Handles grbl.FileLineProcessed
 
         SetValue(ProgressBarFile, Progress)
 
@@ -559,7 +555,7 @@ Partial Public Class FormMain
 
 #Region " Command "
 
-    Private Sub btnSetting_Click(sender As Object, e As EventArgs)
+    Private Sub btnSetting_Click(sender As Object, e As EventArgs) Handles btnSetting.Click
 
         If grbl.IsOpen Then
             OpenForm("FormSettings")
@@ -594,7 +590,7 @@ Partial Public Class FormMain
     End Sub
 
 
-    Private Sub btnBoardInfo_Click(sender As Object, e As EventArgs)
+    Private Sub btnBoardInfo_Click(sender As Object, e As EventArgs) Handles btnBoardInfo.Click
 
         ' The buffer is cleared before sending so only the reply to this command is collected. The
         ' command text comes from the button Tag.
@@ -605,7 +601,7 @@ Partial Public Class FormMain
     End Sub
 
 
-    Private Sub btnFeedModeInfo_Click(sender As Object, e As EventArgs)
+    Private Sub btnFeedModeInfo_Click(sender As Object, e As EventArgs) Handles btnFeedModeInfo.Click
 
         grbl.waitingForResponse = True
         grbl.specialResponseBuffer.Clear()
@@ -614,7 +610,7 @@ Partial Public Class FormMain
     End Sub
 
 
-    Private Sub btnClear_Click(sender As Object, e As EventArgs)
+    Private Sub btnClear_Click(sender As Object, e As EventArgs) Handles btnClear.Click
 
         txbInfo.Clear()
 
@@ -865,7 +861,7 @@ Partial Public Class FormMain
 
 #Region " Joystick "
 
-    Private Sub ckbJoystick_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ckbJoystick_CheckedChanged(sender As Object, e As EventArgs) Handles ckbJoystick.CheckedChanged
 
         ' Jog buttons are disabled while the joystick is checked.
         If sender.checked Then

@@ -14,6 +14,7 @@ Partial Public Class FormMain
 
     'Jog variables
     Private btnJog() As Button
+    Private btnFeed() As Button
 
     'Draw ToolPath
     Private wXY As Integer
@@ -28,7 +29,7 @@ Partial Public Class FormMain
 
 #Region "Jog"
 
-    Private Sub btnJog_MouseDown(sender As Object, e As EventArgs)
+    Private Sub btnJog_MouseDown(sender As Object, e As EventArgs) Handles btnJogXPos.MouseDown, btnJogXNeg.MouseDown, btnYPos.MouseDown, btnYNeg.MouseDown, btnZPos.MouseDown, btnZNeg.MouseDown, btnAPos.MouseDown, btnANeg.MouseDown, btnXAPos.MouseDown, btnXAneg.MouseDown, btnYZPos.MouseDown, btnYZneg.MouseDown
         'Jog elements: X+, X-, Y+, Y- etc
         Dim Btn As Button = DirectCast(sender, Button)
         Dim Cmd As String = ""
@@ -73,7 +74,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub btnJog_MouseUp(sender As Object, e As EventArgs)
+    Private Sub btnJog_MouseUp(sender As Object, e As EventArgs) Handles btnJogXPos.MouseUp, btnJogXNeg.MouseUp, btnYPos.MouseUp, btnYNeg.MouseUp, btnZPos.MouseUp, btnZNeg.MouseUp, btnAPos.MouseUp, btnANeg.MouseUp, btnXAPos.MouseUp, btnXAneg.MouseUp, btnYZPos.MouseUp, btnYZneg.MouseUp
         If Not ckbJoystick.Checked Then
             Exit Sub
         End If
@@ -83,7 +84,7 @@ Partial Public Class FormMain
         CmdFeedBack = True
     End Sub
 
-    Private Sub btnJogInc_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub btnJogInc_MouseDown(sender As Object, e As MouseEventArgs) Handles btnJog1.MouseDown, btnJog2.MouseDown, btnJog3.MouseDown, btnJog4.MouseDown, btnJog5.MouseDown
         'Jog Increment
         Dim dist As Single
         If e.Button = Windows.Forms.MouseButtons.Right Then
@@ -119,7 +120,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub btnControl_Click(sender As Object, e As EventArgs)
+    Private Sub btnControl_Click(sender As Object, e As EventArgs) Handles btnZeroX.Click, btnZeroY.Click, btnZeroZ.Click, btnZeroA.Click, btnZeroWork.Click, btnHomeWork.Click, btnHomeMachine.Click
         Dim Btn As Button = DirectCast(sender, Button)
         Dim Cmd As String = ""
         Dim GoToDisplayToolPathXY As Boolean
@@ -184,7 +185,7 @@ Partial Public Class FormMain
 
 #Region "GCode"
 
-    Private Sub btnLoadFile_Click(sender As Object, e As EventArgs)
+    Private Sub btnLoadFile_Click(sender As Object, e As EventArgs) Handles btnFileOpen.Click
         'Open gcode file
         If grbl.FileRunning Then
             SetAlertMsg(CStr(txt_InWork(LangIndex)))
@@ -212,7 +213,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub btnFileEdit_Click(sender As Object, e As EventArgs)
+    Private Sub btnFileEdit_Click(sender As Object, e As EventArgs) Handles btnFileEdit.Click
         If Not grbl.FileRunning Then
             OpenForm("FormFileEdit")
         Else
@@ -220,7 +221,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub btnFileSend_Click(sender As Object, e As EventArgs)
+    Private Sub btnFileSend_Click(sender As Object, e As EventArgs) Handles btnFileSend.Click
         If grbl.IsOpen Then
             If Not grbl.FileRunning Then
                 ' Ctrl-X soft resets grbl before streaming. The 0.3 s wait gives the controller
@@ -241,12 +242,12 @@ Partial Public Class FormMain
 
 #Region "Manual Data Input"
 
-    Private Sub btnSend_Click(sender As Object, e As EventArgs)
+    Private Sub btnSend_Click(sender As Object, e As EventArgs) Handles btnSend.Click
         grbl.AddLine(txbSend.Text, True)
         txbSend.Text = ""
     End Sub
 
-    Private Sub txbSend_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txbSend_KeyDown(sender As Object, e As KeyEventArgs) Handles txbSend.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Suppressing the key keeps Enter from reaching the text box.
             e.SuppressKeyPress = True
@@ -259,11 +260,11 @@ Partial Public Class FormMain
 
 #Region "Misc"
 
-    Private Sub ckbVerbose_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ckbVerbose_CheckedChanged(sender As Object, e As EventArgs) Handles ckbVerbose.CheckedChanged
         grbl.Verbose = ckbVerbose.Checked
     End Sub
 
-    Private Sub ButtonFeedStop_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonFeedStop_Click(sender As Object, e As EventArgs) Handles btnFeedStop.Click
         'Reset grbl.
         'Immediately halts the machine and any other actives tasks by disabling g-code parser and feed hold (and M7 coolant). Then goes into an ALARM state,
         'which locks out all g-code and $ commands. Position is retained and accurate, but can be cleared with $H or if power was lost.
@@ -281,13 +282,13 @@ Partial Public Class FormMain
         If grbl.FileRunning Then grbl.FileSendCancel() 'stop sending gcode file
     End Sub
 
-    Private Sub ButtonReset_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonReset_Click(sender As Object, e As EventArgs) Handles btnReset.Click
         ' $X clears the grbl alarm lock left by a reset.
         grbl.AddLine("$X", True)
         SetButtonFeedStop(False)
     End Sub
 
-    Private Sub ButtonFeedHold_Click(sender As Object, e As EventArgs)
+    Private Sub ButtonFeedHold_Click(sender As Object, e As EventArgs) Handles btnFeedHold.Click
         Dim col As Color
         col = sender.BackColor
         ' The button color holds the hold state: the default color means running, so a click
@@ -324,7 +325,7 @@ Partial Public Class FormMain
 
 #Region "Feed Rate"
 
-    Private Sub Spindle_Click(sender As Object, e As EventArgs)
+    Private Sub Spindle_Click(sender As Object, e As EventArgs) Handles btnSpindle.Click
         'Spindle activate/desactivate
         If Not grbl.IsOpen Then
             SetAlertMsg(CStr(txt_PortNotOpen(LangIndex)))
@@ -343,7 +344,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub btnFeedRateRatio_Click(sender As Object, e As EventArgs)
+    Private Sub btnFeedRateRatio_Click(sender As Object, e As EventArgs) Handles btnFeedRatio1.Click, btnFeedRatio2.Click, btnFeedRatio3.Click, btnFeedRatio4.Click
         'Feed rate ratio 100%, 50%, 25%, 10%
         Dim aButton() As Button = New Button() {btnFeedRatio1, btnFeedRatio2, btnFeedRatio3, btnFeedRatio4}
         For i = 0 To aButton.Length - 1
@@ -360,21 +361,21 @@ Partial Public Class FormMain
         grbl.AddLine("F" & FeedRate, True)
     End Sub
 
-    Private Sub txbFeedRate_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txbFeedRate_TextChanged(sender As Object, e As EventArgs) Handles txbFeedRate.TextChanged
         'Feed Rate
         FeedRate = Val(txbFeedRate.Text) * FeedRateRatio
         If Not grbl.IsOpen Then Exit Sub
         grbl.AddLine("F" & FeedRate, True)
     End Sub
 
-    Private Sub txbSpindle_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txbSpindle_TextChanged(sender As Object, e As EventArgs) Handles txbSpindle.TextChanged
         'Spindle speed
         If grbl.IsOpen And btnSpindle.Text = txt_SetOFF(LangIndex) Then
             grbl.AddLine("S" & Val(txbSpindle.Text), True)
         End If
     End Sub
 
-    Private Sub ckbM4_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ckbM4_CheckedChanged(sender As Object, e As EventArgs) Handles ckbM4.CheckedChanged
         If sender.checked Then
             spinCMD = "M4"
         Else
@@ -386,7 +387,7 @@ Partial Public Class FormMain
 
 #Region "Override"
 
-    Private Sub btnOVRFeedPlus_Click(sender As Object, e As EventArgs)
+    Private Sub btnOVRFeedPlus_Click(sender As Object, e As EventArgs) Handles btnOVRFeedPlus.Click
         'Feed Override +
         If grbl.IsOpen Then
             grbl.SendImmediateHEX(&H91)
@@ -398,7 +399,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub btnOVRFeedMinus_Click(sender As Object, e As EventArgs)
+    Private Sub btnOVRFeedMinus_Click(sender As Object, e As EventArgs) Handles btnOVRFeedMinus.Click
         'Feed override -
         If grbl.IsOpen Then
             grbl.SendImmediateHEX(&H92)
@@ -408,7 +409,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub btnOVRFeedReset_Click(sender As Object, e As EventArgs)
+    Private Sub btnOVRFeedReset_Click(sender As Object, e As EventArgs) Handles btnOVRFeedReset.Click
         If grbl.IsOpen Then
             ' 0x90 returns feed override to 100%, which is offset 0 here.
             grbl.SendImmediateHEX(&H90)
@@ -417,7 +418,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub btnOVRSpindlePlus_Click(sender As Object, e As EventArgs)
+    Private Sub btnOVRSpindlePlus_Click(sender As Object, e As EventArgs) Handles btnOVRSpindlePlus.Click
         'spindle override +
         If grbl.IsOpen Then
             grbl.SendImmediateHEX(&H9A)
@@ -427,7 +428,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub btnOVRSpindleMinus_Click(sender As Object, e As EventArgs)
+    Private Sub btnOVRSpindleMinus_Click(sender As Object, e As EventArgs) Handles btnOVRSpindleMinus.Click
         'spindle override -
         If grbl.IsOpen Then
             grbl.SendImmediateHEX(&H9B)
@@ -437,7 +438,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub btnOVRSpindleReset_Click(sender As Object, e As EventArgs)
+    Private Sub btnOVRSpindleReset_Click(sender As Object, e As EventArgs) Handles btnOVRSpindleReset.Click
         If grbl.IsOpen Then
             ' 0x99 returns spindle override to 100%, which is offset 0 here.
             grbl.SendImmediateHEX(&H99)

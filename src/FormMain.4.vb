@@ -253,7 +253,7 @@ Partial Public Class FormMain
         End Try
     End Sub
 
-    Private Sub btnZoom_Click(sender As Object, e As EventArgs)
+    Private Sub btnZoom_Click(sender As Object, e As EventArgs) Handles btnZoom.Click
 
         ' Tag "Zoom" fits the view to the toolpath, and without a toolpath nothing happens. Any
         ' other tag fits the machine area.
@@ -264,6 +264,48 @@ Partial Public Class FormMain
             ZoomToMachineArea()
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Fits the machine area in both views; btnZoom's next click then fits the tool path.
+    ''' </summary>
+    Public Sub ZoomToMachineArea()
+        ' Before the first connection the max travels are still 0: the scale is kept.
+        FitViews(0, grbl.Xmax, 0, grbl.Ymax, 0, If(grbl.nbAxis = 3, grbl.Amax, grbl.Xmax), 0, grbl.Zmax)
+        btnZoom.Tag = "Zoom"
+    End Sub
+
+    ''' <summary>
+    ''' Fits the extents of the loaded tool path in both views.
+    ''' </summary>
+    Public Sub ZoomToToolPath()
+        If IsNothing(gcodeDraw) OrElse gcodeDraw.Length = 0 Then Return
+        ' The path is drawn in the machine frame: program coordinates plus machine less work.
+        Dim xs = gcodeDraw.Select(Function(p) p.X + Xm - Xw), ys = gcodeDraw.Select(Function(p) p.Y + Ym - Yw)
+        Dim zs = gcodeDraw.Select(Function(p) p.Z + Zm - Zw), hs = If(grbl.nbAxis = 3, gcodeDraw.Select(Function(p) p.A + Am - Aw), xs)
+        FitViews(xs.Min, xs.Max, ys.Min, ys.Max, hs.Min, hs.Max, zs.Min, zs.Max)
+        btnZoom.Tag = "Machine"
+    End Sub
+
+    ''' <summary>
+    ''' Sets sF and the pan offsets so that x0..x1 by y0..y1 fills ptbXY and h0..h1 by z0..z1
+    ''' fills ptbAZ. decX is shared by both views, and so is decY on 3 axes.
+    ''' </summary>
+    Private Sub FitViews(x0 As Double, x1 As Double, y0 As Double, y1 As Double, h0 As Double, h1 As Double, z0 As Double, z1 As Double)
+        If grbl.nbAxis = 3 Then
+            x0 = Math.Min(x0, h0) : x1 = Math.Max(x1, h1) : h0 = x0 : h1 = x1
+            y0 = Math.Min(y0, z0) : y1 = Math.Max(y1, z1) : z0 = y0 : z1 = y1
+        End If
+        Dim scale As Double = Double.MaxValue
+        For Each fit In {(x1 - x0, wXY), (y1 - y0, hXY), (h1 - h0, wAZ), (z1 - z0, hAZ)}
+            If fit.Item1 > 0 Then scale = Math.Min(scale, (fit.Item2 - 2 * dec) / fit.Item1)
+        Next
+        If scale < Double.MaxValue And scale > 0 Then sF = CSng(scale)
+        decX = CInt(-x0 * sF)
+        decY = CInt(y0 * sF)
+        decZ = CInt(z0 * sF)
+        DrawToolPathXY()
+        DrawToolPathAZ()
     End Sub
 
     Private Sub ptbXY_MouseHover(sender As Object, e As EventArgs) Handles ptbXY.MouseHover
@@ -293,6 +335,24 @@ Partial Public Class FormMain
         DrawToolPathAZ
     End Sub
 
+    Private Sub ptbXY_MouseDown(sender As Object, e As MouseEventArgs) Handles ptbXY.MouseDown
+        ptStartXY = e.Location
+        decEndXY = New Point(decX, decY)
+    End Sub
+
+    Private Sub ptbXY_MouseUp(sender As Object, e As MouseEventArgs) Handles ptbXY.MouseUp
+        decEndXY = New Point(decX, decY)
+    End Sub
+
+    Private Sub ptbAZ_MouseDown(sender As Object, e As MouseEventArgs) Handles ptbAZ.MouseDown
+        ptStartAZ = e.Location
+        decEndAZ = New Point(decX, If(grbl.nbAxis = 3, decY, decZ))
+    End Sub
+
+    Private Sub ptbAZ_MouseUp(sender As Object, e As MouseEventArgs) Handles ptbAZ.MouseUp
+        decEndAZ = New Point(decX, If(grbl.nbAxis = 3, decY, decZ))
+    End Sub
+
     Private Sub ptbAZ_MouseMove(sender As Object, e As MouseEventArgs) Handles ptbAZ.MouseMove
         If Not Control.MouseButtons.HasFlag(MouseButtons.Left) Then Exit Sub
         ' A horizontal drag here pans X in both views. A vertical drag pans decY, shared with XY,
@@ -309,7 +369,7 @@ Partial Public Class FormMain
 
 #Region "Client recording"
 
-    Private Sub btnRecord_Click(sender As Object, e As EventArgs)
+    Private Sub btnRecord_Click(sender As Object, e As EventArgs) Handles btnRecord.Click
         ' The button's back colour holds the recording state; ColorDefault means idle.
         Select Case CType(sender.BackColor, Color)
             Case ColorDefault
@@ -349,7 +409,7 @@ Partial Public Class FormMain
         End Select
     End Sub
 
-    Private Sub textBox_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub textBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txbFeedRate.KeyPress, txbSpindle.KeyPress
         ' allow only valid characters
 
         If Not Char.IsControl(e.KeyChar) AndAlso Not Char.IsDigit(e.KeyChar) AndAlso e.KeyChar <> "."c Then

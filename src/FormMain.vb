@@ -6,7 +6,7 @@ Partial Public Class FormMain
 
     Private WithEvents ptbAZ As PictureBox
     Private WithEvents ptbXY As PictureBox
-    Public WithEvents grbl As GrblInterface
+    Public WithEvents grbl As New GrblInterface
     Private WithEvents DemoTimer As Timer
 
     Public Sub New()
@@ -156,7 +156,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub FormMain_Shown(sender As Object, e As EventArgs)
+    Private Sub FormMain_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         If init.ShowDisclaimer Then OpenForm("FormCredits")
         ' Runs the demo tick once at startup rather than waiting for the first 2 minute interval.
         If Not ApplicationIU Then DemoTimer_Tick()
@@ -165,7 +165,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub FormMain_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub FormMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Same condition as in Load, because DemoTimer is created only in demo mode.
         If Not ApplicationIU Then DemoTimer.Stop()
         init.keepTrace = ckbKeepTrace.Checked
@@ -196,12 +196,12 @@ Partial Public Class FormMain
 
     End Sub
 
-    Private Sub FormMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FormMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         rs.ResizeAllControls(Me, Me.Width, Me.Height)
 
     End Sub
 
-    Private Sub FormMain_SizeChanged(sender As Object, e As EventArgs)
+    Private Sub FormMain_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
         wXY = ptbXY.ClientSize.Width
         hXY = ptbXY.ClientSize.Height
         wAZ = ptbXY.ClientSize.Width
@@ -349,7 +349,7 @@ Partial Public Class FormMain
 
     End Sub
 
-    Private Sub cbbLanguage_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cbbLanguage_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbbLanguage.SelectedIndexChanged
         If cbbLanguage.SelectedItem Is Nothing Or SkipChange Then Exit Sub
 
         SetLang(cbbLanguage.SelectedIndex)
@@ -363,7 +363,7 @@ Partial Public Class FormMain
 
     End Sub
 
-    Private Sub cbbPorts_Click(sender As Object, e As EventArgs)
+    Private Sub cbbPorts_Click(sender As Object, e As EventArgs) Handles cbbPorts.Click
         ' Scan available ports when dropdown is open
         If Not grbl.IsOpen Then RefreshPorts()
     End Sub
