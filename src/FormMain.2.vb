@@ -68,6 +68,7 @@ Partial Public Class FormMain
                     ' Settings and axes are read only after the banner, and the offset is reset
                     ' after the axis count is known.
                     grbl.Open()
+                    SetPortStatusLED(True)
 
                     ' Set Options
                     grbl.AutoStatusUpdates = True
@@ -98,6 +99,7 @@ Partial Public Class FormMain
                 Wait(0.3)
                 ResetOffset()
                 grbl.Close()
+                SetPortStatusLED(False)
                 AddText(txbInfo, "Disconnected..." & vbNewLine)
                 lblXWork.Text = "---.---"
                 lblYWork.Text = "---.---"
@@ -305,9 +307,9 @@ Partial Public Class FormMain
 
             ' Update working buttons
             If Status.Contains("Hold") Then
-                ' Feed hold is disabled while holding and enabled in Run or Idle; other states
-                ' leave the button as it is.
-                btnFeedHold.Invoke(New MethodInvoker(Sub() btnFeedHold.Enabled = False))
+                ' While holding, feed hold shows the paused state, so its next click resumes; it is
+                ' enabled in Run or Idle, and other states leave the button as it is.
+                btnFeedHold.Invoke(New MethodInvoker(Sub() SetButtonFeedHold(True)))
 
             ElseIf Status.Contains("Run") = True Or Status.Contains("Idle") = True Then
                 btnFeedHold.Invoke(New MethodInvoker(Sub() btnFeedHold.Enabled = True))

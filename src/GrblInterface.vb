@@ -74,6 +74,11 @@ Public Class GrblInterface
     Public Sub Close()
         If statusTimer IsNot Nothing Then statusTimer.Dispose()
         If port IsNot Nothing Then port.Close()
+        ' The reading thread may be waiting for the window with a last line: it ends first, so
+        ' that no report comes after "Disconnected".
+        Do While reader IsNot Nothing AndAlso reader.IsAlive
+            Wait(0.05)
+        Loop
         FileRunning = False
         mGRblState = "Disconnected"
         RaiseEvent StatusUpdate(mGRblState)
