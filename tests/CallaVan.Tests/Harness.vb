@@ -140,7 +140,7 @@ Public MustInherit Class Harness
     ''' Starts the board stand-in behind a virtual serial port that the port list shows.
     ''' </summary>
     Protected Function StartBoard(Optional axes As Integer = 3) As String
-        Dim port As String = "/dev/ttyUSB7"
+        Dim port As String = If(Environment.GetEnvironmentVariable("GRBL_TEST_PORT"), "/dev/ttyUSB7")
         Dim exe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "board", "GrblBoard.exe"))
         board = Process.Start(New ProcessStartInfo("socat", "pty,link=" & port & ",raw,echo=0 ""EXEC:mono " & exe & " --axes " & axes & """") With {.UseShellExecute = False})
         Assert.True(Until(Function() File.Exists(port)))
