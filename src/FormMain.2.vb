@@ -316,8 +316,9 @@ Partial Public Class FormMain
 
             End If
 
-            If Status.Contains("Alarm") Then
-                ' Stop is enabled on Alarm and disabled on Idle; other states leave it unchanged.
+            If Not Status.Contains("Idle") Then
+                ' Stop is enabled while the board runs, holds, jogs or is in alarm, and disabled on
+                ' Idle.
                 btnFeedStop.Invoke(New MethodInvoker(Sub() btnFeedStop.Enabled = True))
 
             ElseIf Status.Contains("Idle") Then
@@ -347,8 +348,8 @@ Partial Public Class FormMain
 
             End If
 
-            ' Update colors
-            btn_PortState.Invoke(New MethodInvoker(Sub() btn_PortState.BackColor = Color.FromArgb(67, 71, 78)))
+            ' Update colors: the port LED stays green while the board reports
+            btn_PortState.Invoke(New MethodInvoker(Sub() btn_PortState.BackColor = Color.Green))
 
             ' Update values (All axes)
             SetText(lblXWork, "X: " & FormatNumber(Xw, 3))

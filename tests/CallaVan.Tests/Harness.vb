@@ -29,11 +29,16 @@ Public MustInherit Class Harness
     ''' Opens the main window on a machine (0 laser, 1 mill, 2 hot wire) and an MCU.
     ''' </summary>
     Protected Sub Open(Optional machine As Integer = 1, Optional mcu As Integer = 0)
+        ' The drawn path is the module's, and a new start has none.
+        CallaVan.gcode.gcodeMotion = Nothing
+        CallaVan.gcode.gcodeDraw = Nothing
         CallaVan.init.CNCconfig = CallaVan.CNCconfig(machine)
         CallaVan.init.MCUconfig = CallaVan.MCUconfig(mcu)
         Main = New CallaVan.FormMain()
         Answering(Sub()
                       Main.Show()
+                      ' The demo notice, from a thread of its own, keeps the window from input.
+                      Until(Function() Messages.Contains(CallaVan.txt_NoLicence(0)))
                       Pump(0.3)
                   End Sub)
     End Sub
@@ -142,6 +147,7 @@ Public MustInherit Class Harness
     Protected Function StartBoard(Optional axes As Integer = 3) As String
         Dim port As String = If(Environment.GetEnvironmentVariable("GRBL_TEST_PORT"), "/dev/ttyUSB7")
         Dim exe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "board", "GrblBoard.exe"))
+        If File.Exists(port) OrElse Directory.Exists(port) Then File.Delete(port)
         board = Process.Start(New ProcessStartInfo("socat", "pty,link=" & port & ",raw,echo=0 ""EXEC:mono " & exe & " --axes " & axes & """") With {.UseShellExecute = False})
         Assert.True(Until(Function() File.Exists(port)))
         Return port
@@ -162,7 +168,8 @@ Public MustInherit Class Harness
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f.InvokeRequired Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close)) Else f.Close()
         Next
-        If board IsNot Nothing AndAlso Not board.HasExited Then board.Kill()
+        ' socat ends the board and removes its port link on SIGTERM.
+        If board IsNot Nothing AndAlso Not board.HasExited Then Process.Start("kill", board.Id.ToString()).WaitForExit()
         Pump(0.2)
     End Sub
 
