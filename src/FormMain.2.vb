@@ -348,7 +348,7 @@ Partial Public Class FormMain
 
             End If
 
-            ' Update colors: the port LED stays green while the board reports
+            ' Update colors: the port LED stays green while the board reports.
             btn_PortState.Invoke(New MethodInvoker(Sub() btn_PortState.BackColor = Color.Green))
 
             ' Update values (All axes)
