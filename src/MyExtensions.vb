@@ -19,7 +19,6 @@ Public Module MyExtensions
     ''' </summary>
     <Extension>
     Public Sub Add(Of T)(ByRef items() As T, item As T)
-        If items Is Nothing Then ReDim items(-1)
         ReDim Preserve items(items.Length)
         items(items.Length - 1) = item
     End Sub
