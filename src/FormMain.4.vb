@@ -431,9 +431,8 @@ Partial Public Class FormMain
         ' first.
         grbl.SendImmediate("!")
         Call 0.3.Wait()
-        ' The notice runs on its own thread, so the tick handler does not wait for the user.
-        Dim tdev As New Thread(Sub() MsgBox(Language.txt_NoLicence(Language.LangIndex), MsgBoxStyle.Exclamation))
-        tdev.Start()
+        ' The notice is queued to the UI thread, so the tick handler does not wait for the user.
+        BeginInvoke(New MethodInvoker(Sub() MsgBox(Language.txt_NoLicence(Language.LangIndex), MsgBoxStyle.Exclamation)))
     End Sub
 
 #End Region

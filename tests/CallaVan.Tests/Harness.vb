@@ -37,7 +37,7 @@ Public MustInherit Class Harness
         Main = New CallaVan.FormMain()
         Answering(Sub()
                       Main.Show()
-                      ' The demo notice, from a thread of its own, keeps the window from input.
+                      ' The demo notice keeps the window from input until it is closed.
                       Until(Function() Messages.Contains(CallaVan.txt_NoLicence(0)))
                       Pump(0.3)
                   End Sub)
@@ -58,15 +58,14 @@ Public MustInherit Class Harness
     End Sub
 
     Private Sub AnswerModal(text As String)
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-            ' The demo notice comes from a thread of its own.
+        ' A box built on another thread is left open, so that no message is counted from there.
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not x.InvokeRequired).ToList()
             Dim msg As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If msg IsNot Nothing Then
                 Messages.Add(CStr(msg.GetValue(f)))
-                If f.InvokeRequired Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close)) Else f.Close()
+                f.Close()
                 Continue For
             End If
-            If f.InvokeRequired Then Continue For
             Dim box As Control = AllControls(f).FirstOrDefault(Function(c) TypeOf c Is TextBox OrElse TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)
             If text IsNot Nothing AndAlso box IsNot Nothing Then box.Text = text
             AllControls(f).OfType(Of Button)().First(Function(b) {"OK", "Open", "Save"}.Contains(b.Text)).PerformClick()
