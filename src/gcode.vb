@@ -8,7 +8,6 @@ Public Module gcode
 
     Private Function ExtractGXYZA(s As String) As Point4D
         Dim p As New Point4D
-        If s = "" Then Return p
         If s.Contains("G90") Then
             isG91 = False
             ' Spaces go so that "X 10" still matches.
@@ -19,7 +18,6 @@ Public Module gcode
         Else
             s = s.Replace(" ", "")
         End If
-        If s = "" Then Return p
         Dim number As String = "([+-]?[0-9.]+)"
         Dim mG As Match = Regex.Match(s, "G" & number, RegexOptions.IgnoreCase)
         Dim mX As Match = Regex.Match(s, "X" & number, RegexOptions.IgnoreCase)
@@ -28,6 +26,9 @@ Public Module gcode
         Dim mA As Match = Regex.Match(s, "A" & number, RegexOptions.IgnoreCase)
         Dim mI As Match = Regex.Match(s, "I" & number, RegexOptions.IgnoreCase)
         Dim mJ As Match = Regex.Match(s, "J" & number, RegexOptions.IgnoreCase)
+        ' A line with neither a G word nor an axis word (blank, M, S, F, G90 or G91 alone) adds no
+        ' point and leaves the last point as it is.
+        If Not (mG.Success Or mX.Success Or mY.Success Or mZ.Success Or mA.Success) Then p.G = -1 : Return p
         ' In absolute mode a line with a G word starts from the last kept point, so axes it leaves
         ' out keep their values. In relative mode it starts at zero, so missing axes add nothing.
         If mG.Success AndAlso Not isG91 Then
@@ -55,8 +56,8 @@ Public Module gcode
             p.A = p.A + lastPt.A
         End If
 
-        ' Only G0 to G3 are kept and become the new last point. A line without a G word counts as
-        ' G0.
+        ' Only G0 to G3 are kept and become the new last point. A line with axis words but no G
+        ' word counts as G0.
         If p.G <= 3 Then
             lastPt = p.Clone
         Else

@@ -72,13 +72,14 @@ Public Class MainWindowTests
     Public Sub LoadedFileDrawsItsPathInBothViews()
         Open(machine:=1)
         Dim emptyXY As Integer = CountPixels(ViewXY, pathBlue)
-        Dim file As String = LoadGcode("G90 G0 X10 Y10 Z5", "G1 X40 Y10 Z-2 F500", "G2 X40 Y40 I0 J15",
-                                       "G3 X10 Y40 I-15 J0", "G91 G1 X-5 Y-5", "G90 G0 Z10")
+        Dim file As String = LoadGcode("G90 G0 X10 Y10 Z5", "M3 S1000", "G1 X40 Z-2 F500", "G2 X40 Y40 I0 J15",
+                                       "G3 X10 Y40 I-15 J0", "G91", "(relative)", "G1 X-5 Y-5", "G90", "", "G0 Z10")
         Assert.Equal("callavan-path.nc", Main.lblFileName.Text)
         Assert.Equal(Path.GetDirectoryName(file), init.GCodeFolder)
         Dim pts = gcode.gcodeDraw
         Assert.Equal({0, 1, 2, 3, 1, 0}, pts.Select(Function(p) p.G))
-        ' G91 adds to the last point; G90 with only Z keeps X and Y.
+        ' Lines without a G or an axis word add no point; G91 adds to the last point; G90 with
+        ' only Z keeps X and Y.
         Assert.Equal(New Single() {5, 35, -2}, {pts(4).X, pts(4).Y, pts(4).Z})
         Assert.Equal(New Single() {5, 35, 10}, {pts(5).X, pts(5).Y, pts(5).Z})
         Assert.True(CountPixels(ViewXY, pathBlue) > emptyXY + 50)
