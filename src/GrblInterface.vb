@@ -51,6 +51,8 @@ Public Class GrblInterface
     Private feed, spin As Integer
     ' Who waits for each "ok" or "error" still to come, in order: True for a line of the file.
     Private ReadOnly pending As New Queue(Of Boolean)
+    ' How many of those were written before the last reset, which the board will never answer.
+    Private staleLines As Integer = 0
     Private fileIndex, fileDone, fileCount As Integer
     Private readingSettings As Boolean = False
 
@@ -89,12 +91,15 @@ Public Class GrblInterface
     ''' </summary>
     Public Sub SendImmediate(text As String)
         If Not IsOpen Then Return
-        Try
-            SyncLock port
-                port.Write(text)
-            End SyncLock
-        Catch
-        End Try
+        SyncLock pending
+            If text = Chr(24) Then staleLines = pending.Count
+            Try
+                SyncLock port
+                    port.Write(text)
+                End SyncLock
+            Catch
+            End Try
+        End SyncLock
     End Sub
 
     ''' <summary>
@@ -116,8 +121,8 @@ Public Class GrblInterface
     Private Sub WriteLine(line As String, ofFile As Boolean)
         SyncLock pending
             pending.Enqueue(ofFile)
+            SendImmediate(line & vbLf)
         End SyncLock
-        SendImmediate(line & vbLf)
     End Sub
 
     Public Function GetFeedRate() As Integer
@@ -234,13 +239,14 @@ Public Class GrblInterface
             Dim ofFile As Boolean = False
             SyncLock pending
                 If pending.Count > 0 Then ofFile = pending.Dequeue()
+                If staleLines > 0 Then staleLines -= 1
             End SyncLock
             If line <> "ok" Then RaiseEvent GrblError(line)
             If ofFile Then
                 If Not FileRunning Then Return
                 fileDone += 1
                 RaiseEvent FileLineProcessed(CInt(100 * fileDone / Math.Max(fileCount, 1)))
-                SendNextFileLine()
+                If FileRunning Then SendNextFileLine()
             ElseIf readingSettings Then
                 readingSettings = False
             ElseIf waitingForResponse Then
@@ -257,10 +263,14 @@ Public Class GrblInterface
         ElseIf waitingForResponse Then
             specialResponseBuffer.AppendLine(line)
         Else
-            ' After a reset the board has forgotten the lines it had not answered.
+            ' After a reset the board has forgotten the lines it had not answered when the reset was
+            ' sent; lines written since then are answered after this banner.
             If line.StartsWith("Grbl ") Then
                 SyncLock pending
-                    pending.Clear()
+                    For i As Integer = 1 To Math.Min(staleLines, pending.Count)
+                        pending.Dequeue()
+                    Next
+                    staleLines = 0
                 End SyncLock
             End If
             RaiseEvent DataReceived(line)

@@ -150,6 +150,52 @@ Public Class BoardTests
     End Sub
 
     <Fact>
+    Public Sub StreamRunsToTheEndWhenTheResetBannerIsReadLate()
+        Open(machine:=1)
+        Dim file As String = TempFile("late.nc", "G1 X2 F600", "G1 Y2", "G1 X0", "G1 Y0")
+        Answering(AddressOf Main.btnFileOpen.PerformClick, file)
+        Connect()
+        ' A slow status report holds the reading thread, so the banner that answers the send
+        ' button's reset is read after the first line of the file went out.
+        Dim hold As Boolean = True, held As Boolean = False
+        AddHandler Main.grbl.StatusUpdate, Sub()
+                                               If Not hold Then Return
+                                               hold = False
+                                               held = True
+                                               Threading.Thread.Sleep(1000)
+                                           End Sub
+        Assert.True(Until(Function() held))
+        Main.btnFileSend.PerformClick()
+        Assert.True(Until(Function() Console().Contains("Sending completed")))
+        Assert.True(Until(Function() Idle() AndAlso MachineX() = 0 AndAlso Main.lblYMachine.Text = "Y: 0.000"))
+    End Sub
+
+    <Fact>
+    Public Sub StopWhileAnAnswerIsHandledSendsNoMoreLines()
+        Open(machine:=1)
+        Dim file As String = TempFile("stop.nc", Enumerable.Range(1, 300).Select(Function(i) "G1 X" & (i Mod 50) & " F3000").ToArray())
+        Answering(AddressOf Main.btnFileOpen.PerformClick, file)
+        Connect()
+        Main.ckb_MotorsStop.Checked = False
+        ' Stop is clicked while the reading thread is still handling the "ok" of a file line.
+        Dim hold As Boolean = False, held As Boolean = False
+        AddHandler Main.grbl.FileLineProcessed, Sub()
+                                                    If Not hold Then Return
+                                                    hold = False
+                                                    held = True
+                                                    Threading.Thread.Sleep(500)
+                                                End Sub
+        Main.btnFileSend.PerformClick()
+        Assert.True(Until(Function() Main.ProgressBarFile.Value > 10))
+        hold = True
+        Assert.True(Until(Function() held))
+        Main.btnFeedStop.PerformClick()
+        Pump(1)
+        ' A line sent after the reset would be refused with error:9.
+        Assert.Equal("ALARM:3", Main.lblAlert.Text)
+    End Sub
+
+    <Fact>
     Public Sub ManualCommandsAndErrors()
         Open(machine:=1)
         Connect()
