@@ -307,12 +307,14 @@ Partial Public Class FormMain
 
             ' Update working buttons
             If Status.Contains("Hold") Then
-                ' While holding, feed hold shows the paused state, so its next click resumes; it is
-                ' enabled in Run or Idle, and other states leave the button as it is.
+                ' Feed hold shows the state that the board reports: paused while holding, so its
+                ' next click resumes, and running in Run or Idle, where it is enabled and its next
+                ' click holds; other states leave the button as it is.
                 btnFeedHold.Invoke(New MethodInvoker(Sub() SetButtonFeedHold(True)))
 
             ElseIf Status.Contains("Run") = True Or Status.Contains("Idle") = True Then
                 btnFeedHold.Invoke(New MethodInvoker(Sub() btnFeedHold.Enabled = True))
+                btnFeedHold.Invoke(New MethodInvoker(Sub() SetButtonFeedHold(False)))
 
             End If
 

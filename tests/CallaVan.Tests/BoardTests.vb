@@ -212,7 +212,7 @@ Public Class BoardTests
     Public Sub FeedHoldResumeAndStopWithMotorsHeld()
         Open(machine:=1)
         Connect()
-        Send("G1 X10 F300")
+        Send("G1 X10 F150")
         Assert.True(Until(Function() Main.grbl.mGRblState = "Run"))
         Main.btnFeedHold.PerformClick()
         Assert.True(Until(Function() Main.grbl.mGRblState = "Hold:0"))
@@ -220,9 +220,22 @@ Public Class BoardTests
         Dim held As Double = MachineX()
         Pump(0.5)
         Assert.Equal(held, MachineX())
+        ' A slow report holds the reading thread, so reports of the hold are read after the
+        ' resume click: the button shows paused again only until the board reports Run.
+        Dim late As Boolean = True, waited As Boolean = False
+        AddHandler Main.grbl.StatusUpdate, Sub(state)
+                                               If Not late OrElse state <> "Hold:0" Then Return
+                                               late = False
+                                               waited = True
+                                               Threading.Thread.Sleep(1000)
+                                           End Sub
+        Assert.True(Until(Function() waited))
+        Pump(0.4)
         Main.btnFeedHold.PerformClick()
-        Assert.True(Until(Function() Main.grbl.mGRblState = "Run"))
-        Assert.Equal(Main.ColorDefault, Main.btnFeedHold.BackColor)
+        Assert.True(Until(Function() Main.grbl.mGRblState = "Run" AndAlso Main.btnFeedHold.BackColor = Main.ColorDefault))
+        ' So the next click holds the board again.
+        Main.btnFeedHold.PerformClick()
+        Assert.True(Until(Function() Main.grbl.mGRblState = "Hold:0"))
         ' With "motors stop", as the window starts, the hold comes first and the reset leaves no
         ' alarm.
         Main.btnFeedStop.PerformClick()
