@@ -26,6 +26,15 @@ Public MustInherit Class Harness
     End Property
 
     ''' <summary>
+    ''' Each test starts as a first start does, with none of the settings that an earlier test or
+    ''' run saved.
+    ''' </summary>
+    Public Sub New()
+        File.Delete(CStr(GetType(CallaVan.init).GetField("FilePath", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)))
+        GetType(CallaVan.init).TypeInitializer.Invoke(Nothing, Nothing)
+    End Sub
+
+    ''' <summary>
     ''' Opens the main window on a machine (0 laser, 1 mill, 2 hot wire) and an MCU.
     ''' </summary>
     Protected Sub Open(Optional machine As Integer = 1, Optional mcu As Integer = 0)
