@@ -150,10 +150,11 @@ Public MustInherit Class Harness
     End Function
 
     ''' <summary>
-    ''' Starts the board stand-in behind a virtual serial port that the port list shows.
+    ''' Starts the board stand-in behind a virtual serial port that the port list shows, one of
+    ''' this test run's own, so that a run beside it cannot take the port's link.
     ''' </summary>
     Protected Function StartBoard(Optional axes As Integer = 3) As String
-        Dim port As String = If(Environment.GetEnvironmentVariable("GRBL_TEST_PORT"), "/dev/ttyUSB7")
+        Dim port As String = If(Environment.GetEnvironmentVariable("GRBL_TEST_PORT"), "/dev/ttyUSB" & Process.GetCurrentProcess().Id)
         Dim exe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "board", "GrblBoard.exe"))
         If File.Exists(port) OrElse Directory.Exists(port) Then File.Delete(port)
         board = Process.Start(New ProcessStartInfo("socat", "pty,link=" & port & ",raw,echo=0 ""EXEC:mono " & exe & " --axes " & axes & """") With {.UseShellExecute = False})
