@@ -23,6 +23,8 @@ Partial Public Class FormMain
     Private currTime, prevTime As Double
 
     Private KeyHold, KeyJogA, KeyJogL, KeyJogR As Boolean
+    ' The keys whose key up sends the jog cancel.
+    Private ReadOnly JogKeys() As Keys = {Keys.Left, Keys.Right, Keys.Up, Keys.Down, Keys.PageUp, Keys.PageDown}
 
 #End Region
 
@@ -751,9 +753,9 @@ Partial Public Class FormMain
             txbFeedRate.Focus()
 
             ' Key auto-repeat would otherwise queue another jog line on every repeat. KeyHold is
-            ' cleared only on an arrow or Page key up.
-            KeyHold = True ' Prevent key repeat
-            CmdFeedBack = False
+            ' set only by an arrow or Page key, and cleared only on its key up.
+            KeyHold = JogKeys.Contains(lparam) ' Prevent key repeat
+            If KeyHold Then CmdFeedBack = False
 
             Select Case lparam
                 Case Keys.Right
@@ -789,8 +791,8 @@ Partial Public Class FormMain
             ' Set focus to avoid arrow keys to be read by other controls (such as txbFeedRate)
             txbFeedRate.Focus()
 
-            KeyHold = True ' Prevent key repeat
-            CmdFeedBack = False
+            KeyHold = JogKeys.Contains(lparam) ' Prevent key repeat
+            If KeyHold Then CmdFeedBack = False
 
             Select Case lparam
                 Case Keys.Right
@@ -813,8 +815,8 @@ Partial Public Class FormMain
             ' Set focus to avoid arrow keys to be read by other controls (such as txbFeedRate)
             txbFeedRate.Focus()
 
-            KeyHold = True ' Prevent key repeat
-            CmdFeedBack = False
+            KeyHold = JogKeys.Contains(lparam) ' Prevent key repeat
+            If KeyHold Then CmdFeedBack = False
 
             Select Case lparam
                 Case Keys.Right

@@ -99,7 +99,7 @@ Partial Public Class FormMain
                 ' is the selected one.
                 sender.Text = Math.Abs(dist).ToString
                 If CType(sender.BackColor, Color) = ColorActivated Then
-                    JogIncrement = dist
+                    JogIncrement = Math.Abs(dist)
                 End If
                 ' All jog button values are stored and saved, not only the edited one.
                 For i = 0 To btnJog.Length - 1
@@ -207,8 +207,8 @@ Partial Public Class FormMain
                     DrawToolPathAZ()
                     ' The folder is remembered for the next dialog.
                     init.GCodeFolder = System.IO.Path.GetDirectoryName(FileName)
+                    lblFileName.Text = System.IO.Path.GetFileName(fd.FileName)
                 End If
-                lblFileName.Text = System.IO.Path.GetFileName(fd.FileName)
             End If
         End If
     End Sub
@@ -482,6 +482,7 @@ Partial Public Class FormMain
                     For c = 0 To CInt(Round((-decX + wXY) / (grid * sF)))
                         g.DrawLine(pen, New Point(CInt(decX + dec + c * grid * sF), decY + hXY - dec), New Point(CInt(decX + dec + c * grid * sF), -dec))
                     Next
+                    pen.Dispose()
                 Next
                 'Working area
                 g.DrawRectangle(pen4, New Rectangle(decX + dec, CInt((decY + hXY - dec) - (grbl.Ymax * sF)), CInt(grbl.Xmax * sF), CInt(grbl.Ymax * sF)))
@@ -505,12 +506,13 @@ Partial Public Class FormMain
                             Dim r As Single
                             r = CSng((((pt2.X - pt0.X) ^ 2 + (pt2.Y - pt0.Y) ^ 2)) ^ 0.5)
                             ' When start and end coincide, the arc is a full circle. It is drawn
-                            ' as two halves through the point opposite the start, pt0 + 2*(I,J).
+                            ' as two halves through the point opposite the start, 2*(I,J) away
+                            ' with Y flipped as for every point.
                             If pt0 <> pt1 Then
                                 DrawArcBetweenTwoPoints(g, pen5, pt0, pt1, r, CBool(gcode.gcodeDraw(i).G = 3))
                             Else 'center small arc
                                 Dim pt3 As PointF
-                                pt3 = New PointF(CSng(pt0.X + 2 * gcode.gcodeDraw(i).I * sF), CSng(pt0.Y + 2 * gcode.gcodeDraw(i).J * sF))
+                                pt3 = New PointF(CSng(pt0.X + 2 * gcode.gcodeDraw(i).I * sF), CSng(pt0.Y - 2 * gcode.gcodeDraw(i).J * sF))
                                 DrawArcBetweenTwoPoints(g, pen5, pt0, pt3, r, False)
                                 DrawArcBetweenTwoPoints(g, pen5, pt3, pt0, r, False)
                             End If

@@ -61,6 +61,7 @@ Partial Public Class FormMain
                             ' the full height.
                             g.DrawLine(pen, New Point(decX + dec + (i * grid * sF), decY + hAZ - dec), New Point(decX + dec + (i * grid * sF), -dec))
                         Next
+                        pen.Dispose()
                     Next
 
                     ' machine limit black
@@ -115,6 +116,7 @@ Partial Public Class FormMain
                         For i As Integer = 0 To (-decX + wAZ) / sF / grid
                             g.DrawLine(pen, New Point(decX + dec + (i * grid * sF), decZ + hAZ - dec), New Point(decX + dec + (i * grid * sF), -dec))
                         Next
+                        pen.Dispose()
                     Next
 
                     ' machine limit black
@@ -149,7 +151,7 @@ Partial Public Class FormMain
     Private Sub DrawToolPosXY(KeepTrace As Boolean)
 
         Try
-            Dim bm As New Bitmap(wXY, hXY, PixelFormat.Format32bppPArgb)
+            Dim bm As Bitmap
             Try
                 ' With KeepTrace, the circle is drawn onto bmXY itself, so positions accumulate.
                 ' Otherwise it goes on a clone and only the current position shows.
@@ -176,7 +178,7 @@ Partial Public Class FormMain
     Private Sub DrawToolPosAZ(KeepTrace As Boolean)
 
         Try
-            Dim bm As New Bitmap(wAZ, hAZ, PixelFormat.Format32bppPArgb)
+            Dim bm As Bitmap
             Try
                 If KeepTrace Then
                     bm = bmAZ

@@ -96,8 +96,8 @@ Partial Public Class FormMain
 
         wXY = ptbXY.ClientSize.Width
         hXY = ptbXY.ClientSize.Height
-        wAZ = ptbXY.ClientSize.Width
-        hAZ = ptbXY.ClientSize.Height
+        wAZ = ptbAZ.ClientSize.Width
+        hAZ = ptbAZ.ClientSize.Height
         ZoomToMachineArea()
         grbl.Xmax = wXY
         grbl.Ymax = hXY
@@ -204,8 +204,8 @@ Partial Public Class FormMain
     Private Sub FormMain_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
         wXY = ptbXY.ClientSize.Width
         hXY = ptbXY.ClientSize.Height
-        wAZ = ptbXY.ClientSize.Width
-        hAZ = ptbXY.ClientSize.Height
+        wAZ = ptbAZ.ClientSize.Width
+        hAZ = ptbAZ.ClientSize.Height
 
         ' The Tag records the current zoom mode, so a resize keeps the same view.
         If btnZoom.Tag = "Zoom" Then

@@ -8,6 +8,7 @@ Public Module gcode
 
     Private Function ExtractGXYZA(s As String) As Point4D
         Dim p As New Point4D
+        s = s.ToUpper
         If s.Contains("G90") Then
             isG91 = False
             ' Spaces go so that "X 10" still matches.
@@ -29,10 +30,12 @@ Public Module gcode
         ' A line with neither a G word nor an axis word (blank, M, S, F, G90 or G91 alone) adds no
         ' point and leaves the last point as it is.
         If Not (mG.Success Or mX.Success Or mY.Success Or mZ.Success Or mA.Success) Then p.G = -1 : Return p
-        ' In absolute mode a line with a G word starts from the last kept point, so axes it leaves
-        ' out keep their values. In relative mode it starts at zero, so missing axes add nothing.
-        If mG.Success AndAlso Not isG91 Then
+        ' In absolute mode a line starts from the last kept point, so axes it leaves out keep their
+        ' values, while its G code and arc offsets are its own. In relative mode it starts at zero,
+        ' so missing axes add nothing.
+        If Not isG91 Then
             p = lastPt.Clone
+            p.G = 0 : p.I = 0 : p.J = 0
         End If
 
         If mG.Success Then p.G = CInt(Val(mG.Captures(0).Value.Substring(1))) 'G

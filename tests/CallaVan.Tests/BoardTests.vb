@@ -63,7 +63,12 @@ Public Class BoardTests
         Raise(Main.btnYPos, "MouseDown", Press())
         Assert.Contains("G91 G1 Y+1 G93 F60", Console())
         Assert.True(Until(Function() Idle() AndAlso Main.lblYMachine.Text = "Y: 1.000"))
-        ' A right click changes an increment; one that is no number is refused.
+        ' A right click changes an increment, and a negative one jogs by its size as shown.
+        Answering(Sub() Raise(Main.btnJog2, "MouseDown", Press(MouseButtons.Right)), "-2")
+        Assert.Equal("2", Main.btnJog2.Text)
+        Raise(Main.btnJogXPos, "MouseDown", Press())
+        Assert.True(Until(Function() Idle() AndAlso Main.lblXMachine.Text = "X: 3.000"))
+        ' One that is no number is refused.
         Answering(Sub() Raise(Main.btnJog5, "MouseDown", Press(MouseButtons.Right)), "abc")
         Assert.Contains(txt_NumberError(0), Messages)
         Assert.Equal("100", Main.btnJog5.Text)
@@ -93,9 +98,10 @@ Public Class BoardTests
         Raise(Main.btnXAPos, "MouseDown", Press())
         Assert.True(Until(Function() Idle() AndAlso Main.lblAMachine.Text = "A: 1.000"))
         Assert.Equal("X: 1.000", Main.lblXMachine.Text)
-        ' Ctrl with an arrow jogs X and A together until the key is released.
+        ' Ctrl with an arrow jogs X and A together until the key is released, also after Ctrl
+        ' with another key.
         Dim over As Point = Main.txbInfo.PointToScreen(New Point(20, 20))
-        Dim xdo As Process = Process.Start("xdotool", "mousemove " & over.X & " " & over.Y & " click 1 sleep 0.3 keydown ctrl keydown Right sleep 1 keyup Right keyup ctrl")
+        Dim xdo As Process = Process.Start("xdotool", "mousemove " & over.X & " " & over.Y & " click 1 sleep 0.3 key ctrl+s sleep 0.3 keydown ctrl keydown Right sleep 1 keyup Right keyup ctrl")
         Assert.True(Until(Function() xdo.HasExited))
         Assert.True(Until(Function() Idle() AndAlso MachineX() > 1.5))
         Assert.Equal(MachineX(), Main.grbl.GetCoordinate(GrblInterface.CoordSystem.Machine, GrblInterface.AxisLetter.A), 3)

@@ -73,17 +73,31 @@ Public Class MainWindowTests
         Open(machine:=1)
         Dim emptyXY As Integer = CountPixels(ViewXY, pathBlue)
         Dim file As String = LoadGcode("G90 G0 X10 Y10 Z5", "M3 S1000", "G1 X40 Z-2 F500", "G2 X40 Y40 I0 J15",
-                                       "G3 X10 Y40 I-15 J0", "G91", "(relative)", "G1 X-5 Y-5", "G90", "", "G0 Z10")
+                                       "G3 X10 Y40 I-15", "G91", "(relative)", "G1 X-5 Y-5", "G90", "", "G0 Z10",
+                                       "X20", "g91", "g1 x5")
         Assert.Equal("callavan-path.nc", Main.lblFileName.Text)
         Assert.Equal(Path.GetDirectoryName(file), init.GCodeFolder)
         Dim pts = gcode.gcodeDraw
-        Assert.Equal({0, 1, 2, 3, 1, 0}, pts.Select(Function(p) p.G))
-        ' Lines without a G or an axis word add no point; G91 adds to the last point; G90 with
-        ' only Z keeps X and Y.
+        Assert.Equal({0, 1, 2, 3, 1, 0, 0, 1}, pts.Select(Function(p) p.G))
+        ' An arc that leaves out J has J 0. Lines without a G or an axis word add no point; G91
+        ' adds to the last point; in G90 a line keeps the axes it leaves out, G word or not; the
+        ' mode words count in lowercase too.
+        Assert.Equal(0.0F, pts(3).J)
         Assert.Equal(New Single() {5, 35, -2}, {pts(4).X, pts(4).Y, pts(4).Z})
         Assert.Equal(New Single() {5, 35, 10}, {pts(5).X, pts(5).Y, pts(5).Z})
+        Assert.Equal(New Single() {20, 35, 10}, {pts(6).X, pts(6).Y, pts(6).Z})
+        Assert.Equal(New Single() {25, 35, 10}, {pts(7).X, pts(7).Y, pts(7).Z})
         Assert.True(CountPixels(ViewXY, pathBlue) > emptyXY + 50)
         Assert.True(CountPixels(ViewAZ, pathBlue) > 20)
+        ' A full circle with its centre above the start is drawn above the start.
+        LoadGcode("G0 X100 Y100", "G2 X100 Y100 I0 J40")
+        Dim bm As New Bitmap(ViewXY.Image)
+        Dim x0 As Integer = CInt(Field(Of Integer)(Main, "decX") + Main.dec + 100 * Main.sF)
+        Dim y0 As Integer = CInt(Field(Of Integer)(Main, "decY") + ViewXY.ClientSize.Height - Main.dec - 100 * Main.sF)
+        Dim r As Integer = CInt(40 * Main.sF)
+        Dim blueFrom = Function(top As Integer) Enumerable.Range(x0 - r, 2 * r).Sum(Function(x) Enumerable.Range(top, 2 * r).Count(Function(y) bm.GetPixel(x, y).ToArgb() = pathBlue.ToArgb()))
+        Assert.True(blueFrom(y0 - 2 * r - 3) > 20)
+        Assert.Equal(0, blueFrom(y0 + 3))
     End Sub
 
     <Fact>
