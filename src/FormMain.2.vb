@@ -843,8 +843,7 @@ Partial Public Class FormMain
                 KeyJogR = False
             End If
 
-            If KeyHold And (lparam = Keys.Left Or lparam = Keys.Right Or lparam = Keys.Up Or lparam = Keys.Down Or
-                            lparam = Keys.PageUp Or lparam = Keys.PageDown) Then
+            If KeyHold And JogKeys.Contains(lparam) Then
                 ' 0x85 is GRBL's jog cancel real-time command.
                 grbl.SendImmediateHEX(&H85)
                 CmdFeedBack = True
