@@ -158,7 +158,7 @@ Partial Public Class FormMain
     End Sub
 
 
-    Private Sub btnUserManualClick(sender As Object, e As EventArgs) Handles button1.Click
+    Private Sub btnUserManual_Click(sender As Object, e As EventArgs) Handles btnUserManual.Click
 
         Try
             Process.Start("explorer.exe", Application.StartupPath & "\Documentation")
@@ -169,14 +169,14 @@ Partial Public Class FormMain
     End Sub
 
 
-    Private Sub btnCredits_Click(sender As Object, e As EventArgs) Handles button2.Click
+    Private Sub btnCredits_Click(sender As Object, e As EventArgs) Handles btnCredits.Click
 
         OpenForm("FormCredits")
 
     End Sub
 
 
-    Private Sub btnRegister_Click(sender As Object, e As EventArgs) Handles button3.Click
+    Private Sub btnRegister_Click(sender As Object, e As EventArgs) Handles btnRegister.Click
 
         OpenForm("FormRegister")
 

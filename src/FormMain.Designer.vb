@@ -117,9 +117,9 @@ Partial Class FormMain
         Me.btnOpenPort = New System.Windows.Forms.Button()
         Me.cbbMachine = New System.Windows.Forms.ComboBox()
         Me.btnFlashArduino = New System.Windows.Forms.Button()
-        Me.button1 = New System.Windows.Forms.Button()
-        Me.button2 = New System.Windows.Forms.Button()
-        Me.button3 = New System.Windows.Forms.Button()
+        Me.btnUserManual = New System.Windows.Forms.Button()
+        Me.btnCredits = New System.Windows.Forms.Button()
+        Me.btnRegister = New System.Windows.Forms.Button()
         Me.cbbLanguage = New System.Windows.Forms.ComboBox()
         Me.TimerJog = New System.Windows.Forms.Timer(Me.components)
         Me.cbbMCU = New System.Windows.Forms.ComboBox()
@@ -1362,38 +1362,38 @@ Partial Class FormMain
         Me.btnFlashArduino.TabIndex = 69
         Me.btnFlashArduino.UseVisualStyleBackColor = False
         '
-        'button1
+        'btnUserManual
         '
-        Me.button1.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.button1.BackgroundImage = CType(resources.GetObject("button1.BackgroundImage"), System.Drawing.Image)
-        Me.button1.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
-        Me.button1.Location = New System.Drawing.Point(471, 2)
-        Me.button1.Name = "button1"
-        Me.button1.Size = New System.Drawing.Size(29, 24)
-        Me.button1.TabIndex = 70
-        Me.button1.UseVisualStyleBackColor = False
+        Me.btnUserManual.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.btnUserManual.BackgroundImage = CType(resources.GetObject("btnUserManual.BackgroundImage"), System.Drawing.Image)
+        Me.btnUserManual.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
+        Me.btnUserManual.Location = New System.Drawing.Point(471, 2)
+        Me.btnUserManual.Name = "btnUserManual"
+        Me.btnUserManual.Size = New System.Drawing.Size(29, 24)
+        Me.btnUserManual.TabIndex = 70
+        Me.btnUserManual.UseVisualStyleBackColor = False
         '
-        'button2
+        'btnCredits
         '
-        Me.button2.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.button2.BackgroundImage = CType(resources.GetObject("button2.BackgroundImage"), System.Drawing.Image)
-        Me.button2.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
-        Me.button2.Location = New System.Drawing.Point(506, 2)
-        Me.button2.Name = "button2"
-        Me.button2.Size = New System.Drawing.Size(27, 24)
-        Me.button2.TabIndex = 71
-        Me.button2.UseVisualStyleBackColor = False
+        Me.btnCredits.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.btnCredits.BackgroundImage = CType(resources.GetObject("btnCredits.BackgroundImage"), System.Drawing.Image)
+        Me.btnCredits.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
+        Me.btnCredits.Location = New System.Drawing.Point(506, 2)
+        Me.btnCredits.Name = "btnCredits"
+        Me.btnCredits.Size = New System.Drawing.Size(27, 24)
+        Me.btnCredits.TabIndex = 71
+        Me.btnCredits.UseVisualStyleBackColor = False
         '
-        'button3
+        'btnRegister
         '
-        Me.button3.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.button3.BackgroundImage = CType(resources.GetObject("button3.BackgroundImage"), System.Drawing.Image)
-        Me.button3.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
-        Me.button3.Location = New System.Drawing.Point(539, 3)
-        Me.button3.Name = "button3"
-        Me.button3.Size = New System.Drawing.Size(30, 24)
-        Me.button3.TabIndex = 72
-        Me.button3.UseVisualStyleBackColor = False
+        Me.btnRegister.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.btnRegister.BackgroundImage = CType(resources.GetObject("btnRegister.BackgroundImage"), System.Drawing.Image)
+        Me.btnRegister.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
+        Me.btnRegister.Location = New System.Drawing.Point(539, 3)
+        Me.btnRegister.Name = "btnRegister"
+        Me.btnRegister.Size = New System.Drawing.Size(30, 24)
+        Me.btnRegister.TabIndex = 72
+        Me.btnRegister.UseVisualStyleBackColor = False
         '
         'cbbLanguage
         '
@@ -1499,9 +1499,9 @@ Partial Class FormMain
         Me.Controls.Add(Me.lbl_AxisX)
         Me.Controls.Add(Me.lblAxisY)
         Me.Controls.Add(Me.cbbLanguage)
-        Me.Controls.Add(Me.button3)
-        Me.Controls.Add(Me.button2)
-        Me.Controls.Add(Me.button1)
+        Me.Controls.Add(Me.btnRegister)
+        Me.Controls.Add(Me.btnCredits)
+        Me.Controls.Add(Me.btnUserManual)
         Me.Controls.Add(Me.btnFlashArduino)
         Me.Controls.Add(Me.cbbMachine)
         Me.Controls.Add(Me.btnOpenPort)
@@ -1643,9 +1643,9 @@ Partial Class FormMain
     Friend WithEvents btnOpenPort As System.Windows.Forms.Button
     Friend WithEvents cbbMachine As System.Windows.Forms.ComboBox
     Friend WithEvents btnFlashArduino As System.Windows.Forms.Button
-    Friend WithEvents button1 As System.Windows.Forms.Button
-    Friend WithEvents button2 As System.Windows.Forms.Button
-    Friend WithEvents button3 As System.Windows.Forms.Button
+    Friend WithEvents btnUserManual As System.Windows.Forms.Button
+    Friend WithEvents btnCredits As System.Windows.Forms.Button
+    Friend WithEvents btnRegister As System.Windows.Forms.Button
     Friend WithEvents cbbLanguage As System.Windows.Forms.ComboBox
     Friend WithEvents TimerJog As System.Windows.Forms.Timer
     Friend WithEvents cbbMCU As System.Windows.Forms.ComboBox

@@ -68,7 +68,7 @@ Public Class FormTests
     <Fact>
     Public Sub RegisterShowsNoLicenceAndTakesNoKey()
         Open()
-        Main.button3.PerformClick()
+        Main.btnRegister.PerformClick()
         Dim frm As FormRegister = OpenOne(Of FormRegister)()
         Assert.Contains(AllControls(frm).OfType(Of Label)(), Function(l) l.Text = txt_NoLicence(0))
         Assert.Empty(AllControls(frm).OfType(Of TextBox)())
@@ -105,12 +105,12 @@ Public Class FormTests
     <Fact>
     Public Sub ManualNeedsExplorer()
         Open()
-        Answering(AddressOf Main.button1.PerformClick)
+        Answering(AddressOf Main.btnUserManual.PerformClick)
         Assert.DoesNotContain(txt_NoFile(0), Messages)
         Dim path As String = Environment.GetEnvironmentVariable("PATH")
         Try
             Environment.SetEnvironmentVariable("PATH", "/usr/bin:/bin")
-            Answering(AddressOf Main.button1.PerformClick)
+            Answering(AddressOf Main.btnUserManual.PerformClick)
         Finally
             Environment.SetEnvironmentVariable("PATH", path)
         End Try
