@@ -726,7 +726,7 @@ Partial Public Class FormMain
 
         ' Trap keydown and keyup events.
 
-        Dim lparam As Keys = CType(m.WParam, Keys)
+        Dim keyCode As Keys = CType(m.WParam, Keys)
 
         ' Start JOG on Ctrl key down first
         If m.Msg = WM_KEYDOWN AndAlso Not KeyJogA AndAlso My.Computer.Keyboard.CtrlKeyDown Then
@@ -735,13 +735,13 @@ Partial Public Class FormMain
         End If
 
         ' Start JOG on L-key down
-        If m.Msg = WM_KEYDOWN AndAlso Not KeyJogL AndAlso (lparam = Keys.W Or lparam = Keys.Z) Then
+        If m.Msg = WM_KEYDOWN AndAlso Not KeyJogL AndAlso (keyCode = Keys.W Or keyCode = Keys.Z) Then
             KeyJogL = True
             Return True
         End If
 
         ' Start JOG on R-key down
-        If m.Msg = WM_KEYDOWN AndAlso Not KeyJogR AndAlso lparam = Keys.X Then
+        If m.Msg = WM_KEYDOWN AndAlso Not KeyJogR AndAlso keyCode = Keys.X Then
             KeyJogR = True
             Return True
         End If
@@ -754,10 +754,10 @@ Partial Public Class FormMain
 
             ' Key auto-repeat would otherwise queue another jog line on every repeat. KeyHold is
             ' set only by an arrow or Page key, and cleared only on its key up.
-            KeyHold = JogKeys.Contains(lparam) ' Prevent key repeat
+            KeyHold = JogKeys.Contains(keyCode) ' Prevent key repeat
             If KeyHold Then CmdFeedBack = False
 
-            Select Case lparam
+            Select Case keyCode
                 Case Keys.Right
                     ' $J=G91 is a relative jog; the 10000 distance keeps the axis moving until the
                     ' key-up sends jog cancel. In Ctrl mode on a four-axis machine, X moves with A
@@ -791,10 +791,10 @@ Partial Public Class FormMain
             ' Set focus to avoid arrow keys to be read by other controls (such as txbFeedRate)
             txbFeedRate.Focus()
 
-            KeyHold = JogKeys.Contains(lparam) ' Prevent key repeat
+            KeyHold = JogKeys.Contains(keyCode) ' Prevent key repeat
             If KeyHold Then CmdFeedBack = False
 
-            Select Case lparam
+            Select Case keyCode
                 Case Keys.Right
                     grbl.AddLine("$J=G91 X+10000 F" & FeedRate, True)
                 Case Keys.Left
@@ -815,10 +815,10 @@ Partial Public Class FormMain
             ' Set focus to avoid arrow keys to be read by other controls (such as txbFeedRate)
             txbFeedRate.Focus()
 
-            KeyHold = JogKeys.Contains(lparam) ' Prevent key repeat
+            KeyHold = JogKeys.Contains(keyCode) ' Prevent key repeat
             If KeyHold Then CmdFeedBack = False
 
-            Select Case lparam
+            Select Case keyCode
                 Case Keys.Right
                     grbl.AddLine("$J=G91 A+10000 F" & FeedRate, True)
                 Case Keys.Left
@@ -837,13 +837,13 @@ Partial Public Class FormMain
         If m.Msg = WM_KEYUP Then
 
             ' Stop key repeat
-            If My.Computer.Keyboard.CtrlKeyDown Or lparam = Keys.W Or lparam = Keys.X Or lparam = Keys.Z Then
+            If My.Computer.Keyboard.CtrlKeyDown Or keyCode = Keys.W Or keyCode = Keys.X Or keyCode = Keys.Z Then
                 KeyJogA = False
                 KeyJogL = False
                 KeyJogR = False
             End If
 
-            If KeyHold And JogKeys.Contains(lparam) Then
+            If KeyHold And JogKeys.Contains(keyCode) Then
                 ' 0x85 is GRBL's jog cancel real-time command.
                 grbl.SendImmediateHEX(&H85)
                 CmdFeedBack = True
