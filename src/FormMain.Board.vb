@@ -395,7 +395,7 @@ Partial Public Class FormMain
             ' affecting loaded part programs
             If grbl.FileRunning Then
                 kpToggle = True
-            ElseIf grbl.mGRblState = "Idle" Then
+            ElseIf grbl.mGrblState = "Idle" Then
                 kpToggle = 0
             End If
 

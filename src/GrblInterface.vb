@@ -39,7 +39,7 @@ Public Class GrblInterface
     Public FileRunning As Boolean = False
     Public waitingForResponse As Boolean = False
     Public specialResponseBuffer As New Text.StringBuilder
-    Public mGRblState As String = "Disconnected"
+    Public mGrblState As String = "Disconnected"
     ' The board's $ settings by number, as the last GetSettings read them.
     Public Settings As New SortedDictionary(Of Integer, String)
 
@@ -67,7 +67,7 @@ Public Class GrblInterface
         ' Boards with native USB (32-bit MCUs) send only while DTR is set; the Arduino needs none.
         port.DtrEnable = Not isArduino
         port.Open()
-        mGRblState = "Idle"
+        mGrblState = "Idle"
         reader = New Thread(AddressOf ReadLoop) With {.IsBackground = True}
         reader.Start()
         statusTimer = New Timer(Sub() If AutoStatusUpdates Then SendImmediate("?"), Nothing, 200, 200)
@@ -82,8 +82,8 @@ Public Class GrblInterface
             Wait(0.05)
         Loop
         FileRunning = False
-        mGRblState = "Disconnected"
-        RaiseEvent StatusUpdate(mGRblState)
+        mGrblState = "Disconnected"
+        RaiseEvent StatusUpdate(mGrblState)
     End Sub
 
     ''' <summary>
@@ -306,8 +306,8 @@ Public Class GrblInterface
                 mPos(i) = wPos(i) + wco(i)
             Next
         End If
-        mGRblState = fields(0)
-        RaiseEvent StatusUpdate(mGRblState)
+        mGrblState = fields(0)
+        RaiseEvent StatusUpdate(mGrblState)
     End Sub
 
 End Class

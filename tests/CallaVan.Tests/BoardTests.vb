@@ -15,7 +15,7 @@ Public Class BoardTests
     End Function
 
     Private Function Idle() As Boolean
-        Return Main.grbl.mGRblState = "Idle"
+        Return Main.grbl.mGrblState = "Idle"
     End Function
 
     Private Sub Send(line As String)
@@ -81,7 +81,7 @@ Public Class BoardTests
         Main.ckbJoystick.Checked = True
         Assert.False(Main.btnJog1.Enabled)
         Raise(Main.btnZPos, "MouseDown", Press())
-        Assert.True(Until(Function() Main.grbl.mGRblState = "Jog"))
+        Assert.True(Until(Function() Main.grbl.mGrblState = "Jog"))
         Pump(0.5)
         Raise(Main.btnZPos, "MouseUp", Press())
         Assert.True(Until(AddressOf Idle))
@@ -143,12 +143,12 @@ Public Class BoardTests
         Assert.True(Until(Function() Main.lblYMachine.Text = "Y: 5.000"))
         Assert.True(Until(Function() Idle() AndAlso MachineX() = 0 AndAlso Main.lblYMachine.Text = "Y: 0.000"))
         Main.btnFileSend.PerformClick()
-        Assert.True(Until(Function() Main.btnFeedStop.Enabled AndAlso Main.grbl.mGRblState = "Run"))
+        Assert.True(Until(Function() Main.btnFeedStop.Enabled AndAlso Main.grbl.mGrblState = "Run"))
         ' Without "motors stop" the reset comes at once and the board raises an alarm.
         Main.ckb_MotorsStop.Checked = False
         Main.btnFeedStop.PerformClick()
         Assert.False(Main.grbl.FileRunning)
-        Assert.True(Until(Function() Main.grbl.mGRblState = "Alarm"))
+        Assert.True(Until(Function() Main.grbl.mGrblState = "Alarm"))
         Assert.Equal("ALARM:3", Main.lblAlert.Text)
         ' Reset ($X) unlocks the board.
         Main.btnReset.PerformClick()
@@ -219,9 +219,9 @@ Public Class BoardTests
         Open(machine:=1)
         Connect()
         Send("G1 X10 F150")
-        Assert.True(Until(Function() Main.grbl.mGRblState = "Run"))
+        Assert.True(Until(Function() Main.grbl.mGrblState = "Run"))
         Main.btnFeedHold.PerformClick()
-        Assert.True(Until(Function() Main.grbl.mGRblState = "Hold:0"))
+        Assert.True(Until(Function() Main.grbl.mGrblState = "Hold:0"))
         Assert.Equal(Main.ColorActivated, Main.btnFeedHold.BackColor)
         Dim held As Double = MachineX()
         Pump(0.5)
@@ -238,10 +238,10 @@ Public Class BoardTests
         Assert.True(Until(Function() waited))
         Pump(0.4)
         Main.btnFeedHold.PerformClick()
-        Assert.True(Until(Function() Main.grbl.mGRblState = "Run" AndAlso Main.btnFeedHold.BackColor = Main.ColorDefault))
+        Assert.True(Until(Function() Main.grbl.mGrblState = "Run" AndAlso Main.btnFeedHold.BackColor = Main.ColorDefault))
         ' So the next click holds the board again.
         Main.btnFeedHold.PerformClick()
-        Assert.True(Until(Function() Main.grbl.mGRblState = "Hold:0"))
+        Assert.True(Until(Function() Main.grbl.mGrblState = "Hold:0"))
         ' With "motors stop", as the window starts, the hold comes first and the reset leaves no
         ' alarm.
         Main.btnFeedStop.PerformClick()
@@ -312,7 +312,7 @@ Public Class BoardTests
         Assert.False(Main.btnClear.Enabled)
         Connect()
         Send("G1 X10 F300")
-        Assert.True(Until(Function() Main.grbl.mGRblState = "Run"))
+        Assert.True(Until(Function() Main.grbl.mGrblState = "Run"))
         Messages.Clear()
         Dim demo As Timer = Field(Of Timer)(Main, "_DemoTimer")
         Assert.Equal(120000, demo.Interval)
@@ -320,7 +320,7 @@ Public Class BoardTests
                       GetType(Timer).GetMethod("OnTick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(demo, {EventArgs.Empty})
                       Until(Function() Messages.Count > 0)
                   End Sub)
-        Assert.True(Until(Function() Main.grbl.mGRblState = "Hold:0"))
+        Assert.True(Until(Function() Main.grbl.mGrblState = "Hold:0"))
         Assert.Contains(txt_NoLicence(0), Messages)
     End Sub
 
@@ -331,7 +331,7 @@ Public Class BoardTests
         Main.ckbUseSoftLimits.Checked = True
         Send("G1 X-5 F600")
         Assert.True(Until(Function() Main.lblAlert.Text = txt_MachineLimitsReach(0)))
-        Assert.True(Until(Function() Main.grbl.mGRblState <> "Run"))
+        Assert.True(Until(Function() Main.grbl.mGrblState <> "Run"))
         Assert.InRange(MachineX(), -4.9, 0)
     End Sub
 
