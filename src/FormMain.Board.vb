@@ -38,7 +38,7 @@ Partial Public Class FormMain
         ' Connecting or disconnecting is refused while a file is running or GRBL is in any state
         ' other than Idle or Disconnected.
         If grbl.FileRunning Or Not (lblStatus.Text.Contains("Idle") Or lblStatus.Text.Contains("Disconnected")) Then
-            SetAlertMsg(CStr(Language.txt_InWork(Language.LangIndex)))
+            SetAlertMsg(Language.txt_InWork(Language.LangIndex))
             Exit Sub
         End If
 
@@ -86,11 +86,11 @@ Partial Public Class FormMain
                     ConfigureUI()
 
                 Else
-                    SetAlertMsg(CStr(Language.txt_PortAlreadyOpen(Language.LangIndex)))
+                    SetAlertMsg(Language.txt_PortAlreadyOpen(Language.LangIndex))
                 End If
 
             Else
-                SetAlertMsg(CStr(Language.txt_PortNotSelected(Language.LangIndex)))
+                SetAlertMsg(Language.txt_PortNotSelected(Language.LangIndex))
             End If
 
         Else
@@ -434,7 +434,7 @@ Partial Public Class FormMain
                     Wait(0.3)
                     grbl.SendImmediateHEX(&H18)
 
-                    SetAlertMsg(CStr(Language.txt_MachineLimitsReach(Language.LangIndex)))
+                    SetAlertMsg(Language.txt_MachineLimitsReach(Language.LangIndex))
                     LimitsExceeded = True
 
                 End If
@@ -567,7 +567,7 @@ Partial Public Class FormMain
         If grbl.IsOpen Then
             OpenForm("FormSettings")
         Else
-            SetAlertMsg(CStr(Language.txt_PortNotOpen(Language.LangIndex)))
+            SetAlertMsg(Language.txt_PortNotOpen(Language.LangIndex))
 
         End If
 

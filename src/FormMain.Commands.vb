@@ -49,7 +49,7 @@ Partial Public Class FormMain
             End If
         Else
             ' A single-axis tag such as "X-" plus 5 gives "X-5".
-            Cmd = CType(Btn.Tag + SIncr, String)
+            Cmd = Btn.Tag + SIncr
         End If
         If ckbJoystick.Checked Then
             CmdFeedBack = False
@@ -88,7 +88,7 @@ Partial Public Class FormMain
         'Jog Increment
         Dim dist As Single
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            Dim s As String = InputBox(CStr(txt_NewDisplacement(LangIndex)), "", CType(sender.Text(), String))
+            Dim s As String = InputBox(txt_NewDisplacement(LangIndex), "", sender.Text)
             If s = "" Then
                 Exit Sub
             End If
@@ -188,7 +188,7 @@ Partial Public Class FormMain
     Private Sub btnLoadFile_Click(sender As Object, e As EventArgs) Handles btnFileOpen.Click
         'Open gcode file
         If grbl.FileRunning Then
-            SetAlertMsg(CStr(txt_InWork(LangIndex)))
+            SetAlertMsg(txt_InWork(LangIndex))
         Else
             ' A machine must be selected before a file is loaded.
             If cbbMachine.Text = "" Then
@@ -217,7 +217,7 @@ Partial Public Class FormMain
         If Not grbl.FileRunning Then
             OpenForm("FormFileEdit")
         Else
-            SetAlertMsg(CStr(txt_InWork(LangIndex)))
+            SetAlertMsg(txt_InWork(LangIndex))
         End If
     End Sub
 
@@ -231,10 +231,10 @@ Partial Public Class FormMain
                 AddText(txbInfo, "Start sending to grbl, " & DateTime.Now.ToString("HH:mm:ss") & vbCrLf)
                 grbl.BeginFileSend()
             Else
-                SetAlertMsg(CStr(txt_InWork(LangIndex)))
+                SetAlertMsg(txt_InWork(LangIndex))
             End If
         Else
-            SetAlertMsg(CStr(txt_PortNotOpen(LangIndex)))
+            SetAlertMsg(txt_PortNotOpen(LangIndex))
         End If
     End Sub
 
@@ -328,7 +328,7 @@ Partial Public Class FormMain
     Private Sub Spindle_Click(sender As Object, e As EventArgs) Handles btnSpindle.Click
         'Spindle activate/desactivate
         If Not grbl.IsOpen Then
-            SetAlertMsg(CStr(txt_PortNotOpen(LangIndex)))
+            SetAlertMsg(txt_PortNotOpen(LangIndex))
         Else
             ' The button text holds the spindle state. It reads SetON while the spindle is off.
             If sender.text = txt_SetON(LangIndex) Then
@@ -509,7 +509,7 @@ Partial Public Class FormMain
                             ' as two halves through the point opposite the start, 2*(I,J) away
                             ' with Y flipped as for every point.
                             If pt0 <> pt1 Then
-                                DrawArcBetweenTwoPoints(g, pen5, pt0, pt1, r, CBool(gcode.gcodeDraw(i).G = 3))
+                                DrawArcBetweenTwoPoints(g, pen5, pt0, pt1, r, gcode.gcodeDraw(i).G = 3)
                             Else 'center small arc
                                 Dim pt3 As PointF
                                 pt3 = New PointF(CSng(pt0.X + 2 * gcode.gcodeDraw(i).I * sF), CSng(pt0.Y - 2 * gcode.gcodeDraw(i).J * sF))
