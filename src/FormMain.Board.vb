@@ -396,7 +396,7 @@ Partial Public Class FormMain
             If grbl.FileRunning Then
                 kpToggle = True
             ElseIf grbl.mGrblState = "Idle" Then
-                kpToggle = 0
+                kpToggle = False
             End If
 
             ' Don't erase path while running if KeepTrace checkbox is unchecked

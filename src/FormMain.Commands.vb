@@ -289,11 +289,9 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub ButtonFeedHold_Click(sender As Object, e As EventArgs) Handles btnFeedHold.Click
-        Dim col As Color
-        col = sender.BackColor
         ' The button color holds the hold state: the default color means running, so a click
         ' pauses.
-        If col = ColorDefault Then
+        If btnFeedHold.BackColor = ColorDefault Then
             ' Hold, pause movement
             grbl.SendImmediate("!")
             Wait(0.3)
@@ -346,9 +344,8 @@ Partial Public Class FormMain
 
     Private Sub btnFeedRateRatio_Click(sender As Object, e As EventArgs) Handles btnFeedRatio1.Click, btnFeedRatio2.Click, btnFeedRatio3.Click, btnFeedRatio4.Click
         'Feed rate ratio 100%, 50%, 25%, 10%
-        Dim aButton() As Button = New Button() {btnFeedRatio1, btnFeedRatio2, btnFeedRatio3, btnFeedRatio4}
-        For i = 0 To aButton.Length - 1
-            aButton(i).BackColor = ColorDefault
+        For i = 0 To btnFeed.Length - 1
+            btnFeed(i).BackColor = ColorDefault
         Next
         sender.BackColor = ColorActivated
         FeedRateRatio = Val(sender.Tag)

@@ -397,10 +397,8 @@ Partial Public Class FormMain
                 Try
                     ' StreamWriter overwrites an existing file of that name.
                     Using fileStream As StreamWriter = New StreamWriter(saveFileDialog1.FileName)
-                        Dim ligne As String
                         For Each caractere As Char In txbInfo.Text
-                            ligne = caractere
-                            fileStream.Write(ligne)
+                            fileStream.Write(caractere)
                         Next
                     End Using
                     AddText(txbInfo, "Recording saved to disk" & vbCrLf)
@@ -432,7 +430,7 @@ Partial Public Class FormMain
         ' "!" is the Grbl real-time feed hold. It is sent before the notice so the machine halts
         ' first.
         grbl.SendImmediate("!")
-        Call 0.3.Wait()
+        Wait(0.3)
         ' The notice is queued to the UI thread, so the tick handler does not wait for the user.
         BeginInvoke(New MethodInvoker(Sub() MsgBox(Language.txt_NoLicence(Language.LangIndex), MsgBoxStyle.Exclamation)))
     End Sub

@@ -70,20 +70,17 @@ Partial Public Class FormMain
         ' Without this, setting cbbLanguage.SelectedIndex below would run the language handler,
         ' which saves the settings and restarts the application.
         SkipChange = True
-        Dim cl As Integer = 0
-        For i As Integer = cl To Language.LangsTxt.Length - 1
+        For i As Integer = 0 To Language.LangsTxt.Length - 1
             cbbLanguage.Items.Add(Language.LangsTxt(i))
             ' A saved value that matches no entry leaves SelectedIndex at -1; FormMain_Shown warns
             ' about this for the machine and MCU lists.
             If init.Language = Language.Langs(i) Then cbbLanguage.SelectedIndex = i
         Next
-        Dim cm As Integer = 0
-        For i As Integer = cm To CNCconfig.Length - 1
+        For i As Integer = 0 To CNCconfig.Length - 1
             cbbMachine.Items.Add(CNCconfig(i))
             If init.CNCconfig = CNCconfig(i) Then cbbMachine.SelectedIndex = i
         Next
-        Dim cn As Integer = 0
-        For i As Integer = cn To MCUconfig.Length - 1
+        For i As Integer = 0 To MCUconfig.Length - 1
             cbbMCU.Items.Add(MCUconfig(i))
             If init.MCUconfig = MCUconfig(i) Then cbbMCU.SelectedIndex = i
         Next
@@ -116,8 +113,7 @@ Partial Public Class FormMain
         If init.feedButton = "" Then init.feedButton = "2"
         If init.feedRate = "" Then init.feedRate = "4"
         If init.spindleRate = "" Then init.spindleRate = "500"
-        Dim ca As Integer = 0
-        For i As Integer = ca To btnJog.Length - 1
+        For i As Integer = 0 To btnJog.Length - 1
             ' A saved increment replaces the button text first, so JogIncrement below takes the
             ' saved value.
             If init.jog(i) > 0 Then btnJog(i).Text = init.jog(i).ToString
@@ -129,8 +125,7 @@ Partial Public Class FormMain
         Next
 
         txbFeedRate.Text = init.feedRate
-        Dim cb As Integer = 0
-        For i As Integer = cb To btnFeed.Length - 1
+        For i As Integer = 0 To btnFeed.Length - 1
             If i = init.feedButton Then
                 ' Val returns 0 for a non-numeric Tag, which would make FeedRate 0.
                 FeedRateRatio = Val(btnFeed(i).Tag)
@@ -174,14 +169,12 @@ Partial Public Class FormMain
         init.softLimits = ckbUseSoftLimits.Checked
         init.feedRate = txbFeedRate.Text
         init.spindleRate = txbSpindle.Text
-        Dim cg As Integer = 0
         ' The selected button is found by its ColorActivated back colour; if none has it, the
         ' saved index is kept.
-        For i As Integer = cg To btnFeed.Length - 1
+        For i As Integer = 0 To btnFeed.Length - 1
             If btnFeed(i).BackColor = ColorActivated Then init.feedButton = i
         Next
-        Dim ch As Integer = 0
-        For i As Integer = ch To btnJog.Length - 1
+        For i As Integer = 0 To btnJog.Length - 1
             If btnJog(i).BackColor = ColorActivated Then init.jogButton = i
         Next
         init.Save()
