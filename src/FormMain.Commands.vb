@@ -123,8 +123,8 @@ Partial Public Class FormMain
     Private Sub btnControl_Click(sender As Object, e As EventArgs) Handles btnZeroX.Click, btnZeroY.Click, btnZeroZ.Click, btnZeroA.Click, btnZeroWork.Click, btnHomeWork.Click, btnHomeMachine.Click
         Dim Btn As Button = DirectCast(sender, Button)
         Dim Cmd As String = ""
-        Dim GoToDisplayToolPathXY As Boolean
-        GoToDisplayToolPathXY = ckbKeepTrace.Checked
+        Dim KeepTrace As Boolean
+        KeepTrace = ckbKeepTrace.Checked
         ' Without fast homing, the G0 in the tag becomes G1 at the current feed, so the return
         ' runs at feed rate rather than rapid.
         If Not ckbFastHoming.Checked And sender.name = "btnHomeWork" Then
@@ -160,7 +160,7 @@ Partial Public Class FormMain
             CmdFeedBack = True
         End If
         Wait(0.5)
-        ckbKeepTrace.Checked = GoToDisplayToolPathXY
+        ckbKeepTrace.Checked = KeepTrace
     End Sub
 
     Private Sub ckbJogUseG93_CheckedChanged(sender As Object, e As EventArgs)

@@ -67,9 +67,9 @@ Partial Public Class FormMain
                     ' machine limit black
                     g.DrawRectangle(pen4, New Rectangle(decX + dec, decY + hAZ - dec - (grbl.Zmax * sF), grbl.Amax * sF, grbl.Zmax * sF))
 
-                    ' Mob A
+                    ' Machine origin, A axis
                     g.DrawLine(New Pen(Color.Red, 2), New Point((decX + dec) + ((Am - Aw) * sF), (decY + hAZ - dec) - ((Zm - Zw) * sF)), New Point((decX + dec) + ((Am - Aw + 20) * sF), (decY + hAZ - dec) - ((Zm - Zw) * sF)))
-                    ' Mob Z
+                    ' Machine origin, Z axis
                     g.DrawLine(New Pen(Color.Red, 2), New Point((decX + dec) + ((Am - Aw) * sF), (decY + hAZ - dec) - ((Zm - Zw) * sF)), New Point((decX + dec) + ((Am - Aw) * sF), (decY + hAZ - dec) - ((Zm - Zw + 20) * sF)))
 
                     If Not IsNothing(gcodeDraw) Then
@@ -122,9 +122,9 @@ Partial Public Class FormMain
                     ' machine limit black
                     g.DrawRectangle(pen4, New Rectangle(decX + dec, decZ + hAZ - dec - (grbl.Zmax * sF), grbl.Xmax * sF, grbl.Zmax * sF))
 
-                    ' Mob X
+                    ' Machine origin, X axis
                     g.DrawLine(New Pen(Color.Red, 2), New Point((decX + dec) + ((Xm - Xw) * sF), (decZ + hAZ - dec) - ((Zm - Zw) * sF)), New Point((decX + dec) + ((Xm - Xw + 20) * sF), (decZ + hAZ - dec) - ((Zm - Zw) * sF)))
-                    ' Mob Z
+                    ' Machine origin, Z axis
                     g.DrawLine(New Pen(Color.Red, 2), New Point((decX + dec) + ((Xm - Xw) * sF), (decZ + hAZ - dec) - ((Zm - Zw) * sF)), New Point((decX + dec) + ((Xm - Xw) * sF), (decZ + hAZ - dec) - ((Zm - Zw + 20) * sF)))
 
                     If Not IsNothing(gcodeDraw) Then
@@ -240,10 +240,10 @@ Partial Public Class FormMain
                 ' The centre sits x along the unit normal (-dy, dx) / distance from the chord
                 ' midpoint. Swapping a and b with flip puts it on the other side.
                 Dim c As New PointF(a.X + dx / 2 - x * (dy / distance), a.Y + dy / 2 + x * (dx / distance))
-                Dim pen1 As New Pen(Color.Moccasin, 1)
-                pen1.DashStyle = Drawing2D.DashStyle.DashDot
-                g.DrawLine(pen1, c, a)
-                g.DrawLine(pen1, c, b)
+                Dim radiusPen As New Pen(Color.Moccasin, 1)
+                radiusPen.DashStyle = Drawing2D.DashStyle.DashDot
+                g.DrawLine(radiusPen, c, a)
+                g.DrawLine(radiusPen, c, b)
                 DrawPoint(g, Brushes.Orange, c, 4)
                 ' DrawArc takes degrees measured clockwise in screen coordinates. The start is the
                 ' chord direction minus hangle, turned back 90 degrees, and the sweep is the full
