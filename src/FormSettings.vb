@@ -39,8 +39,6 @@ Public Class FormSettings
         Dim grbl As GrblInterface = CType(Owner, FormMain).grbl
         Dim number As Integer = lvwSettings.SelectedItems(0).Tag
         grbl.AddLine("$" & number & "=" & txbValue.Text.Trim(), True)
-        ' The board answers the change before "$$" is sent, so its "ok" does not end the reading.
-        Wait(0.3)
         grbl.GetSettings()
         ShowSettings()
         For Each item As ListViewItem In lvwSettings.Items

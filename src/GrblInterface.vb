@@ -55,6 +55,8 @@ Public Class GrblInterface
     Private staleLines As Integer = 0
     Private fileIndex, fileDone, fileCount As Integer
     Private readingSettings As Boolean = False
+    ' How many answers come before the one to the "$$" that GetSettings wrote.
+    Private settingsAhead As Integer = 0
 
     Public ReadOnly Property IsOpen As Boolean
         Get
@@ -143,8 +145,11 @@ Public Class GrblInterface
     ''' </summary>
     Public Sub GetSettings()
         Settings.Clear()
-        readingSettings = True
-        AddLine("$$", True)
+        SyncLock pending
+            settingsAhead = pending.Count
+            readingSettings = True
+            AddLine("$$", True)
+        End SyncLock
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Do While readingSettings And sw.Elapsed.TotalSeconds < 3
             Wait(0.05)
@@ -236,10 +241,12 @@ Public Class GrblInterface
         If line.StartsWith("<") Then
             ReadStatus(line.Trim("<"c, ">"c))
         ElseIf line = "ok" OrElse line.StartsWith("error:") Then
-            Dim ofFile As Boolean = False
+            Dim ofFile As Boolean = False, ofSettings As Boolean
             SyncLock pending
                 If pending.Count > 0 Then ofFile = pending.Dequeue()
                 If staleLines > 0 Then staleLines -= 1
+                ofSettings = settingsAhead = 0
+                settingsAhead = Math.Max(settingsAhead - 1, -1)
             End SyncLock
             If line <> "ok" Then RaiseEvent GrblError(line)
             If ofFile Then
@@ -247,7 +254,7 @@ Public Class GrblInterface
                 fileDone += 1
                 RaiseEvent FileLineProcessed(CInt(100 * fileDone / Math.Max(fileCount, 1)))
                 If FileRunning Then SendNextFileLine()
-            ElseIf readingSettings Then
+            ElseIf readingSettings AndAlso ofSettings Then
                 readingSettings = False
             ElseIf waitingForResponse Then
                 waitingForResponse = False
@@ -269,6 +276,7 @@ Public Class GrblInterface
                 SyncLock pending
                     For i As Integer = 1 To Math.Min(staleLines, pending.Count)
                         pending.Dequeue()
+                        settingsAhead = Math.Max(settingsAhead - 1, -1)
                     Next
                     staleLines = 0
                 End SyncLock

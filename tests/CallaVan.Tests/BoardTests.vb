@@ -18,6 +18,13 @@ Public Class BoardTests
         Return Main.grbl.mGrblState = "Idle"
     End Function
 
+    ' Every text that the alert label takes from now on, which its timer may clear 0 to 6 s later.
+    Private Function AlertsShown() As List(Of String)
+        Dim shown As New List(Of String)
+        AddHandler Main.lblAlert.TextChanged, Sub() shown.Add(Main.lblAlert.Text)
+        Return shown
+    End Function
+
     Private Sub Send(line As String)
         Main.txbSend.Text = line
         Main.btnSend.PerformClick()
@@ -146,10 +153,11 @@ Public Class BoardTests
         Assert.True(Until(Function() Main.btnFeedStop.Enabled AndAlso Main.grbl.mGrblState = "Run"))
         ' Without "motors stop" the reset comes at once and the board raises an alarm.
         Main.ckb_MotorsStop.Checked = False
+        Dim alerts As List(Of String) = AlertsShown()
         Main.btnFeedStop.PerformClick()
         Assert.False(Main.grbl.FileRunning)
         Assert.True(Until(Function() Main.grbl.mGrblState = "Alarm"))
-        Assert.Equal("ALARM:3", Main.lblAlert.Text)
+        Assert.Equal({"ALARM:3"}, alerts.Where(Function(a) a <> "- - -"))
         ' Reset ($X) unlocks the board.
         Main.btnReset.PerformClick()
         Assert.True(Until(AddressOf Idle))
@@ -195,10 +203,12 @@ Public Class BoardTests
         Assert.True(Until(Function() Main.ProgressBarFile.Value > 10))
         hold = True
         Assert.True(Until(Function() held))
+        Dim alerts As List(Of String) = AlertsShown()
         Main.btnFeedStop.PerformClick()
+        Assert.True(Until(Function() alerts.Contains("ALARM:3")))
         Pump(1)
         ' A line sent after the reset would be refused with error:9.
-        Assert.Equal("ALARM:3", Main.lblAlert.Text)
+        Assert.Equal({"ALARM:3"}, alerts.Where(Function(a) a <> "- - -"))
     End Sub
 
     <Fact>
