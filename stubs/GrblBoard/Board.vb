@@ -199,7 +199,7 @@ Module Board
                 If Not m.Success OrElse Not Settings.ContainsKey(CInt(m.Groups(1).Value)) Then Return 3
                 If Not Double.TryParse(m.Groups(2).Value, NumberStyles.Float, Inv, v) Then Return 2
                 Dim key = CInt(m.Groups(1).Value)
-                ' The board writes all its settings to its EEPROM, some tenths of a second, before it answers.
+                ' A board writes its settings to EEPROM before it answers, which takes some tenths of a second.
                 Thread.Sleep(400)
                 Settings(key) = If(Settings(key).Contains("."), v.ToString("0.000", Inv), Math.Truncate(v).ToString(Inv))
         End Select
